@@ -296,7 +296,7 @@ Public Class mFrmMT2517
 
         'ヘッダー
         CntHP.mcntHP_NAME(0) = gHeaderTitle
-        CntHP.mcntHP_NAME(1) = gstrName ' 店舗名(ヘッダー用）
+        CntHP.mcntHP_NAME(1) = gstrIni名称 ' 店舗名(ヘッダー用）
         CntHP.mcntHP_NAME(2) = gstrVER ' プログラムのバージョン
         CntHP.mcntHP_NAME(3) = "店舗番号:"
         CntHP.mcntHP_NAME(4) = VB.Format(gintIni店舗, "####0")
