@@ -24,6 +24,7 @@ Namespace frmMASTER_GET
         Public mstrOutNM As String
 
         Private WithEvents mdgvList As New DataGridView
+        Private mctlCaller As Control
 
         Public Sub New()
             Size = New Size(420, 480)
@@ -48,7 +49,12 @@ Namespace frmMASTER_GET
             Dim dvw As DataView
 
             MyBase.OnVisibleChanged(e)
-            If Not Visible Then Exit Sub
+            ' Windows のように、閉じたら呼出元の入力項目へフォーカスを戻す（Mono は戻さない）
+            If Not Visible Then
+                If mctlCaller IsNot Nothing Then mctlCaller.Focus()
+                Exit Sub
+            End If
+            mctlCaller = Application.OpenForms.Cast(Of Form)().First().ActiveControl
             mblnOutFlag = False
             mlngOutCD = 0
             mstrOutNM = ""

@@ -27,12 +27,8 @@ Public Class SalesTests
     End Function
 
     <Test> Public Sub F12で店舗別の表と合計を表示する()
-        mfrm.CntFP.cntFkey_Down_Chk(12)
-        TestHelper.subPump(200)
+        subKey(mfrm, Keys.F12)
         Dim dgv As DataGridView = fncGrid()
-        For Each r As DataGridViewRow In dgv.Rows
-            Console.WriteLine(String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value & "/" & c.FormattedValue)))
-        Next
         Assert.That(dgv.Visible, [Is].True)
         Assert.That(dgv.Rows.Count, [Is].EqualTo(3))
         Dim row As DataGridViewRow = fncRow(1)
@@ -56,5 +52,50 @@ Public Class SalesTests
         Assert.That(TestHelper.fncLabel(mfrm, "lblYUKEI"), [Is].EqualTo("90,000"))
         Assert.That(TestHelper.fncBox(mfrm, "txt店舗From").ReadOnly, [Is].True)
         Assert.That(mfrm.CntFP.mcntFPintF_FUNC(5), [Is].True)
+    End Sub
+
+    <Test> Public Sub 自動更新は当日の売上だけを読み直す()
+        subKey(mfrm, Keys.F12)
+        TestHelper.fncExec("INSERT INTO T_URIAGE VALUES (1, 20261215, 1, 100, 500, 40000), (1, 20261214, 1, 1, 1, 5)")
+        mfrm.GetType().GetMethod("Timer2_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(mfrm, {Nothing, EventArgs.Empty})
+        TestHelper.subPump(100)
+        Assert.That(fncRow(1).Cells("URIAGE").FormattedValue, [Is].EqualTo("160,000"))
+        Assert.That(fncRow(1).Cells("YUKEI").FormattedValue, [Is].EqualTo("90,000"))
+        Assert.That(TestHelper.fncLabel(mfrm, "lblKINGAKU"), [Is].EqualTo("180,000"))
+    End Sub
+
+    <Test> Public Sub 再計算フラグで５秒以内に更新しフラグを戻す()
+        subKey(mfrm, Keys.F12)
+        TestHelper.fncExec("INSERT INTO T_URIAGE VALUES (1, 20261215, 2, 1, 1, 1000)")
+        TestHelper.fncExec("UPDATE M_SYSTEM SET PRICE8 = 1")
+        TestHelper.subPump(6000)
+        Assert.That(fncRow(2).Cells("URIAGE").FormattedValue, [Is].EqualTo("21,000"))
+        Assert.That(CDec(TestHelper.fncScalar("SELECT PRICE8 FROM M_SYSTEM WHERE KAISYA = 1")), [Is].EqualTo(0D))
+    End Sub
+
+    <Test> Public Sub F3で検索前の状態に戻る()
+        subKey(mfrm, Keys.F12)
+        subKey(mfrm, Keys.F3)
+        Assert.That(fncGrid().Visible, [Is].False)
+        Assert.That(TestHelper.fncLabel(mfrm, "lblKINGAKU"), [Is].EqualTo(""))
+        Assert.That(TestHelper.fncBox(mfrm, "txt店舗From").ReadOnly, [Is].False)
+        Assert.That(mfrm.CntFP.mcntFPintF_FUNC(5), [Is].False)
+    End Sub
+
+    <Test> Public Sub 入力した日付で集計する()
+        subType(mfrm, "txt日付From", "20261214", "txt店舗From")
+        subKey(mfrm, Keys.F12)
+        Assert.That(TestHelper.fncBox(mfrm, "txt日付From").Text, [Is].EqualTo("2026/12/14"))
+        Assert.That(fncRow(1).Cells("URIAGE").FormattedValue, [Is].EqualTo("90,000"))
+        Assert.That(fncRow(1).Cells("YOSAN").FormattedValue, [Is].EqualTo("7"))
+    End Sub
+
+    <Test> Public Sub 店舗のない範囲はメッセージ15()
+        Dim lstMsg As List(Of String) = TestHelper.fncCatchMsgBox()
+        subType(mfrm, "txt店舗From", "5", "txt店舗To")
+        subType(mfrm, "txt店舗To", "9", "txt店舗From")
+        subKey(mfrm, Keys.F12)
+        Assert.That(lstMsg, [Is].EqualTo({"該当するデータがありません。"}))
+        Assert.That(fncGrid().Visible, [Is].False)
     End Sub
 End Class

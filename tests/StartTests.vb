@@ -18,3 +18,67 @@ Public Class StartTests
         End Try
     End Sub
 End Class
+
+<TestFixture>
+Public Class CloseTests
+    <SetUp> Public Sub subSetUp()
+        TestHelper.subReset()
+        TestHelper.fncExec("INSERT INTO M_TENPO VALUES (1, 2, '駅前店'), (1, 4, '港店')")
+    End Sub
+
+    <Test> Public Sub 未登録の担当者はメッセージ87で選ぶまで検索を開く()
+        TestHelper.fncExec("UPDATE M_TANTO SET TANTO_CD = 3")
+        Dim strHeader As String = Nothing
+        TestHelper.subOnModal("mfrmMASTER_GET",
+            Sub(f)
+                strHeader = Application.OpenForms.OfType(Of mFrmMT2517)().First().CntHP.mcntHP_NAME(9)
+                subChoose(3)
+            End Sub)
+        Dim frm As mFrmMT2517 = TestHelper.fncStart()
+        Try
+            Assert.That(strHeader, [Is].EqualTo("担当者が登録されていません。"))
+            Assert.That(CLng(frm.CntHP.mcntHP_NAME(8)), [Is].GreaterThan(0))
+        Finally
+            TestHelper.subClose(frm)
+        End Try
+    End Sub
+
+    <Test> Public Sub シフトで２段目のキーを表示する()
+        Dim frm As mFrmMT2517 = TestHelper.fncStart()
+        Try
+            Dim btn As Button = frm.CntFP.Controls.OfType(Of Button)().First()
+            subKey(frm, Keys.ShiftKey)
+            Assert.That(btn.Text, Does.Contain("担当者"))
+            frm.GetType().GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {New KeyEventArgs(Keys.ShiftKey)})
+            Assert.That(btn.Text, Does.Contain("終了"))
+        Finally
+            TestHelper.subClose(frm)
+        End Try
+    End Sub
+
+    <Test> Public Sub 設定のプリンターとF1の店舗範囲は次の起動に残る()
+        Dim frm As mFrmMT2517 = TestHelper.fncStart()
+        subType(frm, "txt店舗From", "2", "txt店舗To")
+        subType(frm, "txt店舗To", "4", "txt店舗From")
+        TestHelper.subOnModal("FrmMT2517_設定",
+            Sub(f)
+                Dim lst As ListBox = f.Controls.OfType(Of ListBox)().First()
+                lst.Items.Add("PDF")
+                lst.SelectedItem = "PDF"
+                f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+            End Sub)
+        subKey(frm, Keys.ShiftKey)
+        subKey(frm, Keys.F5 Or Keys.Shift)
+        Assert.That(gstrPrinterNm, [Is].EqualTo("PDF"))
+        subKey(frm, Keys.F1)
+        Assert.That(frm.IsDisposed, [Is].True)
+        Assert.That(IO.File.ReadAllText(TestHelper.strIniFile, Text.Encoding.GetEncoding("Shift_JIS")), Does.Contain("<Xml担当者>00001</Xml担当者>"))
+        frm = TestHelper.fncStart()
+        Try
+            Assert.That(TestHelper.fncBox(frm, "txt店舗From").Text & "-" & TestHelper.fncBox(frm, "txt店舗To").Text, [Is].EqualTo("2-4"))
+            Assert.That(gstrPrinterNm, [Is].EqualTo("PDF"))
+        Finally
+            TestHelper.subClose(frm)
+        End Try
+    End Sub
+End Class

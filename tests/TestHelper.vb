@@ -46,7 +46,7 @@ Public Class TestHelper
 
     ''' <summary>データと設定ファイルを初期状態に戻す</summary>
     Public Shared Sub subReset()
-        fncExec("TRUNCATE T_URIAGE, T_YOSAN, M_TENPO; UPDATE M_SYSTEM SET PRICE8 = 0; DELETE FROM M_TANTO WHERE TANTO_CD <> 1")
+        fncExec("TRUNCATE T_URIAGE, T_YOSAN, M_TENPO; UPDATE M_SYSTEM SET PRICE8 = 0; DELETE FROM M_TANTO; INSERT INTO M_TANTO (KAISYA, TANTO_CD, TANTO_NM) VALUES (1, 1, '管理者')")
         IO.File.WriteAllBytes(strIniFile, mbytIni)
         IO.File.Delete(strDefFile)
     End Sub
@@ -118,3 +118,41 @@ Public Class TestHelper
         Return frm.Controls.Find(strName, True)(0).Text
     End Function
 End Class
+
+''' <summary>画面操作の補助</summary>
+Public Module TestKeys
+    ''' <summary>キーを押したときと同じ KeyDown を起こす</summary>
+    Public Sub subKey(ctl As Control, key As Keys)
+        ctl.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(key)})
+        TestHelper.subPump(100)
+    End Sub
+
+    ''' <summary>箱に入力してフォーカスを移す（LostFocus の処理を通す）</summary>
+    Public Sub subType(frm As Form, strBox As String, strText As String, strNext As String)
+        Dim box As NnsTextBox.NnsTextBox = TestHelper.fncBox(frm, strBox)
+        frm.ActiveControl = box
+        TestHelper.subPump(50)
+        box.Text = strText
+        frm.ActiveControl = frm.Controls.Find(strNext, True)(0)
+        TestHelper.subPump(100)
+    End Sub
+
+    ''' <summary>マスタ検索が開いたら、コード lngCD の行を選ぶ</summary>
+    Public Sub subChoose(lngCD As Long)
+        TestHelper.subOnModal("mfrmMASTER_GET",
+            Sub(f)
+                Dim dgv As DataGridView = f.Controls.OfType(Of DataGridView)().First()
+                dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow)().First(Function(r) CLng(r.Cells("CD").Value) = lngCD).Cells(0)
+                f.GetType().GetMethod("subSelect", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
+            End Sub)
+    End Sub
+
+    ''' <summary>パスワード画面が開いたら strPass を入れて OK を押す</summary>
+    Public Sub subPassWord(strPass As String)
+        TestHelper.subOnModal("FrmPassWord",
+            Sub(f)
+                f.Controls.OfType(Of NnsTextBox.NnsTextBox)().First().Text = strPass
+                f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+            End Sub)
+    End Sub
+End Module
