@@ -1425,7 +1425,7 @@ Public Class mFrmMT2517
         Dim cbData As IDataObject = Clipboard.GetDataObject()
 
         ' データ形式を調べる 
-        If cbData.GetDataPresent(DataFormats.Bitmap) Then
+        If cbData IsNot Nothing AndAlso cbData.GetDataPresent(DataFormats.Bitmap) Then
             ' When the clipboard holds no bitmap, nothing is written and any earlier
             ' ScreenImage.bmp stays.
             Dim bmp As Bitmap = _

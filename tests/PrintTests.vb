@@ -1,0 +1,51 @@
+''' <summary>F7 ＰＤＦ と画面イメージの印刷</summary>
+<TestFixture>
+Public Class PrintTests
+    Private mfrm As mFrmMT2517
+    Private mstrPDF As String = IO.Path.Combine(IO.Path.GetTempPath(), "MT2517_test.PDF")
+
+    <SetUp> Public Sub subSetUp()
+        TestHelper.subReset()
+        TestHelper.fncExec("INSERT INTO M_TENPO VALUES (1, 1, '本店')")
+        IO.File.Delete(mstrPDF)
+        Using bmp As New Bitmap(400, 300)
+            Graphics.FromImage(bmp).Clear(Color.Blue)
+            bmp.Save("ScreenImage.bmp", Imaging.ImageFormat.Bmp)
+        End Using
+        mfrm = TestHelper.fncStart()
+        subKey(mfrm, Keys.F12)
+    End Sub
+
+    <TearDown> Public Sub subTearDown()
+        TestHelper.subClose(mfrm)
+    End Sub
+
+    <Test> Public Sub 画面イメージを１ページのPDFにする()
+        gobjCommDB.mstrCSV_Write_File_Name = mstrPDF
+        gintPrintType = 3
+        Call New mFrmRptPrint().ShowDialog()
+        Dim strPDF As String = IO.File.ReadAllText(mstrPDF, Text.Encoding.ASCII)
+        Assert.That(strPDF, Does.StartWith("%PDF"))
+        Assert.That(Text.RegularExpressions.Regex.Matches(strPDF, "/Type\s*/Page\b").Count, [Is].EqualTo(1))
+        Assert.That(strPDF, Does.Match("/Subtype\s*/Image"))
+        Assert.That(strPDF, Does.Contain("/MediaBox[0 0 842 595]"))
+    End Sub
+
+    <Test> Public Sub 保存ダイアログの取消はメッセージ21でPDFを作らない()
+        TestHelper.subOnModal("DialogForm", Sub(f) f.Close())
+        subKey(mfrm, Keys.F7)
+        Assert.That(gobjCommDB.mintCSV_Write_Status, [Is].EqualTo(1))
+        Assert.That(mfrm.CntFP.mcntFPstrMsg, [Is].EqualTo("ＰＤＦ出力を中止しました。"))
+        Assert.That(IO.File.Exists(mstrPDF), [Is].False)
+    End Sub
+
+    <Test> Public Sub F5は印刷プレビューを開く()
+        Dim blnPreview As Boolean
+        TestHelper.subOnModal("PrintPreviewDialog", Sub(f)
+                                                       blnPreview = True
+                                                       f.Close()
+                                                   End Sub)
+        subKey(mfrm, Keys.F5)
+        Assert.That(blnPreview, [Is].True)
+    End Sub
+End Class
