@@ -272,6 +272,8 @@ Partial Class mFrmMT2517
         'cbo店舗To
         '
         Me.cbo店舗To.Enabled = False
+        ' Mono は文字欄が 20 ピクセルに収まらない DropDown を閉じるときに止まるため、一覧だけにする
+        Me.cbo店舗To.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cbo店舗To.Font = New System.Drawing.Font("MS UI Gothic", 15.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.cbo店舗To.FormattingEnabled = True
         Me.cbo店舗To.IntegralHeight = False
@@ -284,6 +286,8 @@ Partial Class mFrmMT2517
         'cbo店舗From
         '
         Me.cbo店舗From.Enabled = False
+        ' Mono は文字欄が 20 ピクセルに収まらない DropDown を閉じるときに止まるため、一覧だけにする
+        Me.cbo店舗From.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cbo店舗From.Font = New System.Drawing.Font("MS UI Gothic", 15.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.cbo店舗From.FormattingEnabled = True
         Me.cbo店舗From.IntegralHeight = False
