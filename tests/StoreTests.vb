@@ -69,4 +69,24 @@ Public Class StoreTests
         Assert.That(glngIni担当者, [Is].EqualTo(7))
     End Sub
 
+
+    <Test> Public Sub 担当者の変更は違うパスワードでメッセージ31となり元の担当者のまま()
+        Dim lstMsg As List(Of String) = TestHelper.fncCatchMsgBox()
+        TestHelper.subOnModal("mfrmMASTER_GET",
+            Sub(f)
+                subChoose(7)
+                TestHelper.subOnModal("FrmPassWord",
+                    Sub(p)
+                        TestHelper.subOnModal("mfrmMASTER_GET", Sub(f2) f2.Close())
+                        p.Controls.OfType(Of NnsTextBox.NnsTextBox)().First().Text = "9999"
+                        p.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                    End Sub)
+            End Sub)
+        mfrm.ActiveControl = TestHelper.fncBox(mfrm, "txt店舗From")
+        subKey(mfrm, Keys.ShiftKey)
+        subKey(mfrm, Keys.F1 Or Keys.Shift)
+        Assert.That(lstMsg, [Is].EqualTo({"パスワードが違います。"}))
+        Assert.That(glngIni担当者, [Is].EqualTo(1))
+        Assert.That(mfrm.CntHP.mcntHP_NAME(9), [Is].EqualTo("管理者"))
+    End Sub
 End Class
