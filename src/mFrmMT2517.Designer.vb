@@ -416,7 +416,8 @@ Partial Class mFrmMT2517
         Me.dgvTENPOData.RowHeadersVisible = False
         Me.dgvTENPOData.RowHeadersWidth = 30
         Me.dgvTENPOData.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
-        Me.dgvTENPOData.RowTemplate.Height = 20
+        ' Mono は行より高い文字を描かないため、12 ポイントの数字が収まる 21 にする
+        Me.dgvTENPOData.RowTemplate.Height = 21
         Me.dgvTENPOData.Size = New System.Drawing.Size(960, 424)
         Me.dgvTENPOData.TabIndex = 8
         '
