@@ -1769,6 +1769,9 @@ Public Class mFrmMT2517
                 ' with the password. The screen is then reset.
                 If intTag = 0 Then
                     CntHP.mcntHP_NAME(8) = VB.Format(gFrmMs_Get.mlngOutCD, "####0")
+                    ' The lookup set mblnChk_Cancel; cleared here so the chosen code is checked
+                    ' even when no store box's LostFocus has cleared it.
+                    mblnChk_Cancel = False
                     subTANTO_Get(True)
 
                     Me.SelectNextControl(Me.ActiveControl, True, True, True, True)

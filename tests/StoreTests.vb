@@ -60,6 +60,7 @@ Public Class StoreTests
     End Sub
 
     <Test> Public Sub 担当者の変更は正しいパスワードでヘッダーに入る()
+        subKey(mfrm, Keys.F12)
         subChoose(7)
         subPassWord("1234")
         subKey(mfrm, Keys.ShiftKey)
