@@ -61,15 +61,17 @@ Namespace frmMASTER_GET
             Select Case mintInMaster
                 Case 3
                     Text = "店舗検索"
-                    fncDB_Fill(mcnnMate, dtb, "SELECT TENPO_CD AS ""CD"", TENPO_NM AS ""NM"" FROM M_TENPO WHERE KAISYA = @p0 ORDER BY TENPO_CD", mintInKaisya)
+                    Call New clsTenpo With {.mcnnMate = mcnnMate, .mintKAISYA = mintInKaisya}.fncSQL_DataTable_Index_Get(dtb)
                 Case 14
                     Text = "担当者検索"
                     fncDB_Fill(mcnnMate, dtb, "SELECT TANTO_CD AS ""CD"", TANTO_NM AS ""NM"" FROM M_TANTO WHERE KAISYA = @p0 ORDER BY TANTO_CD", mintInKaisya)
             End Select
             dvw = dtb.DefaultView
             If dtb.Columns.Count > 0 Then
-                If mblnInCond1_Flag Then dvw.RowFilter = fncCond(mstrInCond1_Name, mlngInCond1_From, mlngInCond1_To)
-                If mblnInCond2_Flag Then dvw.RowFilter = "(" & dvw.RowFilter & ") AND " & fncCond(mstrInCond2_Name, mlngInCond2_From, mlngInCond2_To)
+                Dim lstCond As New List(Of String)
+                If mblnInCond1_Flag Then lstCond.Add(fncCond(mstrInCond1_Name, mlngInCond1_From, mlngInCond1_To))
+                If mblnInCond2_Flag Then lstCond.Add(fncCond(mstrInCond2_Name, mlngInCond2_From, mlngInCond2_To))
+                dvw.RowFilter = String.Join(" AND ", lstCond)
             End If
             mdgvList.DataSource = dvw
             mdgvList.Focus()
