@@ -81,12 +81,7 @@ Public Class StoreTests
         TestHelper.subOnModal("mfrmMASTER_GET",
             Sub(f)
                 subChoose(7)
-                TestHelper.subOnModal("FrmPassWord",
-                    Sub(p)
-                        TestHelper.subOnModal("mfrmMASTER_GET", Sub(f2) f2.Close())
-                        p.Controls.OfType(Of NnsTextBox.NnsTextBox)().First().Text = "9999"
-                        p.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
-                    End Sub)
+                subPassWord("9999", Sub() TestHelper.subOnModal("mfrmMASTER_GET", Sub(f2) f2.Close()))
             End Sub)
         mfrm.ActiveControl = TestHelper.fncBox(mfrm, "txt店舗From")
         subKey(mfrm, Keys.ShiftKey)

@@ -147,10 +147,11 @@ Public Module TestKeys
             End Sub)
     End Sub
 
-    ''' <summary>パスワード画面が開いたら strPass を入れて OK を押す</summary>
-    Public Sub subPassWord(strPass As String)
+    ''' <summary>パスワード画面が開いたら（prcBefore を済ませてから）strPass を入れて OK を押す</summary>
+    Public Sub subPassWord(strPass As String, Optional prcBefore As Action = Nothing)
         TestHelper.subOnModal("FrmPassWord",
             Sub(f)
+                If prcBefore IsNot Nothing Then prcBefore()
                 f.Controls.OfType(Of NnsTextBox.NnsTextBox)().First().Text = strPass
                 f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
             End Sub)
