@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # MT2517 リアル店舗別売上状況
-#   ./run.sh        足りないパッケージを入れ、PostgreSQL とデータベースを用意し、ビルドして起動する
+#   ./run.sh        足りないパッケージを入れ、PostgreSQL・プリンターの代役・データベースを用意し、ビルドして起動する
 #   ./run.sh test   同じ準備の後、テストをビルドして実行する（画面が要るので Xvfb の下で）
 set -euo pipefail
 cd "$(dirname "$0")"
@@ -26,6 +26,9 @@ if ! pg_isready -q; then
   fi
   as_pg "$bin/pg_ctl -D $data -l $data/server.log -o '-k $data -h 127.0.0.1 -p 5432' -w start" >/dev/null
 fi
+
+# プリンターの代役（stubs/printer.sh：cups-pdf のキュー PDF）を既定のプリンターにする。F5・F6 に要る
+stubs/printer.sh >/dev/null
 
 export MONO_IOMAP=all FONTCONFIG_FILE=$PWD/src/fonts.conf
 if [ "${1:-}" = test ]; then

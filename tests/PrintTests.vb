@@ -1,4 +1,4 @@
-''' <summary>F7 ＰＤＦ と画面イメージの印刷</summary>
+''' <summary>F7 ＰＤＦ と画面イメージの印刷（F5 表示・F6 即印字）</summary>
 <TestFixture>
 Public Class PrintTests
     Private mfrm As mFrmMT2517
@@ -37,6 +37,16 @@ Public Class PrintTests
         Assert.That(gobjCommDB.mintCSV_Write_Status, [Is].EqualTo(1))
         Assert.That(mfrm.CntFP.mcntFPstrMsg, [Is].EqualTo("ＰＤＦ出力を中止しました。"))
         Assert.That(IO.File.Exists(mstrPDF), [Is].False)
+    End Sub
+
+    <Test> Public Sub F6は画面イメージを既定のプリンターへ送りメッセージ25()
+        ' 既定のプリンターは代役の cups-pdf のキュー PDF で、印刷は $HOME/PDF に PDF として残る
+        Dim strDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim fncCount As Constraints.ActualValueDelegate(Of Integer) = Function() If(IO.Directory.Exists(strDir), IO.Directory.GetFiles(strDir, "*.pdf").Length, 0)
+        Dim intBefore As Integer = fncCount()
+        subKey(mfrm, Keys.F6)
+        Assert.That(mfrm.CntFP.mcntFPstrMsg, [Is].EqualTo("直接印刷終了しました。"))
+        Assert.That(fncCount, [Is].EqualTo(intBefore + 1).After(30000, 500))
     End Sub
 
     <Test> Public Sub F5は印刷プレビューを開く()
