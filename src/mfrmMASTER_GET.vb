@@ -49,12 +49,13 @@ Namespace frmMASTER_GET
             Dim dvw As DataView
 
             MyBase.OnVisibleChanged(e)
-            ' Windows のように、閉じたら呼出元の入力項目へフォーカスを戻す（Mono は戻さない）
+            ' Windows のように、閉じたら呼出元の入力項目へフォーカスを戻す（Mono は戻さない）。
+            ' 呼出元は自分の他に見えている最後の画面（隠れた印刷の画面などが先に残っていることがある）
             If Not Visible Then
                 If mctlCaller IsNot Nothing Then mctlCaller.Focus()
                 Exit Sub
             End If
-            mctlCaller = Application.OpenForms.Cast(Of Form)().First().ActiveControl
+            mctlCaller = Application.OpenForms.Cast(Of Form)().Last(Function(f) f.Visible AndAlso f IsNot Me).ActiveControl
             mblnOutFlag = False
             mlngOutCD = 0
             mstrOutNM = ""

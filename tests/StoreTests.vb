@@ -47,11 +47,6 @@ Public Class StoreTests
         mfrm.ActiveControl = TestHelper.fncBox(mfrm, "txt店舗From")
         subChoose(3)
         subKey(mfrm, Keys.Home)
-        ' Xvfb にはウィンドウマネージャーがなく、検索を閉じてもフォーカスが戻らないことがある
-        mfrm.ActiveControl = TestHelper.fncBox(mfrm, "txt店舗From")
-        TestHelper.subPump(100)
-        mfrm.ActiveControl = TestHelper.fncBox(mfrm, "txt店舗To")
-        TestHelper.subPump(100)
         Assert.That(TestHelper.fncBox(mfrm, "txt店舗From").Text, [Is].EqualTo("3"))
         Assert.That(TestHelper.fncLabel(mfrm, "lbl店舗NmFrom"), [Is].EqualTo("郊外店"))
     End Sub
