@@ -1628,8 +1628,8 @@ Public Class mFrmMT2517
 #Region "ヘルプキー処理"
     ''' <summary>
     ''' Opens the shared master lookup for the item whose index is intTag. Tag 0 means the staff
-    ''' code. The chosen code and name are left in mstrCd and mstrNm, and mintHomeFlag is set to 1
-    ''' for the LostFocus handlers to pick up.
+    ''' code. The chosen code and name are left in mstrCd and mstrNm, and for any other item
+    ''' mintHomeFlag is set to 1 for the LostFocus handlers to pick up.
     ''' </summary>
     Private Sub subHome_Key_Down(intTag As Integer)
         Dim frm汎用ヘルプ As frmMASTER_GET.mfrmMASTER_GET
@@ -1703,7 +1703,8 @@ Public Class mFrmMT2517
 
             If gFrmMs_Get.mblnOutFlag = True Then
 
-                mintHomeFlag = 1
+                ' The staff code (tag 0) goes only into the header, so no store box may take it.
+                If intTag <> 0 Then mintHomeFlag = 1
 
                 ' Each table formats the code without leading zeros and with as many digit places
                 ' as its code width. Example: 3 under "####0" becomes "3".

@@ -26,7 +26,13 @@ Public Class CloseTests
         TestHelper.fncExec("INSERT INTO M_TENPO VALUES (1, 2, '駅前店'), (1, 4, '港店')")
     End Sub
 
-    <Test> Public Sub 未登録の担当者はメッセージ87で選ぶまで検索を開く()
+    <Test> Public Sub 未登録の担当者はメッセージ87で選ぶまで検索を開き店舗範囲は変えない()
+        ' 店舗範囲 2～4 を保存した画面定義で始める
+        TestHelper.subClose(TestHelper.fncStart())
+        Dim sjis As Text.Encoding = Text.Encoding.GetEncoding("Shift_JIS")
+        Dim strDef As String = IO.File.ReadAllText(TestHelper.strDefFile, sjis)
+        strDef = strDef.Replace("<Xml店舗S>00000<", "<Xml店舗S>00002<").Replace("<Xml店舗E>99999<", "<Xml店舗E>00004<")
+        IO.File.WriteAllText(TestHelper.strDefFile, strDef, sjis)
         TestHelper.fncExec("UPDATE M_TANTO SET TANTO_CD = 3")
         Dim strHeader As String = Nothing
         TestHelper.subOnModal("mfrmMASTER_GET",
@@ -37,7 +43,13 @@ Public Class CloseTests
         Dim frm As mFrmMT2517 = TestHelper.fncStart()
         Try
             Assert.That(strHeader, [Is].EqualTo("担当者が登録されていません。"))
-            Assert.That(CLng(frm.CntHP.mcntHP_NAME(8)), [Is].GreaterThan(0))
+            Assert.That(CLng(frm.CntHP.mcntHP_NAME(8)), [Is].EqualTo(3))
+            For Each strBox As String In {"txt店舗From", "txt店舗To", "txt日付From"}
+                frm.ActiveControl = TestHelper.fncBox(frm, strBox)
+                TestHelper.subPump(100)
+            Next
+            Assert.That(TestHelper.fncBox(frm, "txt店舗From").Text & TestHelper.fncLabel(frm, "lbl店舗NmFrom") & "-" &
+                        TestHelper.fncBox(frm, "txt店舗To").Text & TestHelper.fncLabel(frm, "lbl店舗NmTo"), [Is].EqualTo("2駅前店-4港店"))
         Finally
             TestHelper.subClose(frm)
         End Try
