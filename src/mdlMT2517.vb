@@ -63,7 +63,6 @@ Public Module mdlMT2517
     Public gstrAPL_PATH As String
     Public gstrPGMID As String = "MT2517"
     Public gHeaderTitle As String
-    Public gstrName As String
     Public gstrPrinterNm As String
     Public gintSTART_Date As Integer
     Public gintSTART_Time As Integer
