@@ -20,6 +20,12 @@ Public Class TestHelper
         mbytIni = sjis.GetBytes(strIni)
     End Sub
 
+    ''' <summary>設定ファイルを戻す：一部のテストだけの実行でも、次の実行が変わった担当者から始まらない</summary>
+    <OneTimeTearDown>
+    Public Sub subRestore_Ini()
+        IO.File.WriteAllBytes(strIniFile, mbytIni)
+    End Sub
+
     ''' <summary>SQL を実行する（値は @p0, @p1 …）</summary>
     Public Shared Function fncExec(strSQL As String, ParamArray objPrm() As Object) As Integer
         Return fncExecOn(C_Server & "mt2517_test", strSQL, objPrm)
