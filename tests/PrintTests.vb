@@ -42,11 +42,13 @@ Public Class PrintTests
     <Test> Public Sub F6は画面イメージを既定のプリンターへ送りメッセージ25()
         ' 既定のプリンターは代役の cups-pdf のキュー PDF で、印刷は $HOME/PDF に PDF として残る
         Dim strDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Dim fncCount As Constraints.ActualValueDelegate(Of Integer) = Function() If(IO.Directory.Exists(strDir), IO.Directory.GetFiles(strDir, "*.pdf").Length, 0)
-        Dim intBefore As Integer = fncCount()
+        ' cups-pdf のファイル名はジョブ番号によるので、数ではなく押した後に書かれた PDF を数える
+        Dim dtStart As Date = Now.AddSeconds(-1)
+        Dim fncCount As Constraints.ActualValueDelegate(Of Integer) =
+            Function() If(IO.Directory.Exists(strDir), IO.Directory.GetFiles(strDir, "*.pdf").Count(Function(f) IO.File.GetLastWriteTime(f) >= dtStart), 0)
         subKey(mfrm, Keys.F6)
         Assert.That(mfrm.CntFP.mcntFPstrMsg, [Is].EqualTo("直接印刷終了しました。"))
-        Assert.That(fncCount, [Is].EqualTo(intBefore + 1).After(30000, 500))
+        Assert.That(fncCount, [Is].EqualTo(1).After(30000, 500))
     End Sub
 
     <Test> Public Sub F5は印刷プレビューを開く()
