@@ -30,7 +30,8 @@ fi
 # プリンターの代役（stubs/printer.sh：cups-pdf のキュー PDF）を既定のプリンターにする。F5・F6 に要る
 stubs/printer.sh >/dev/null
 
-export MONO_IOMAP=all FONTCONFIG_FILE=$PWD/src/fonts.conf
+# MONO_WINFORMS_XIM_STYLE=disabled：Mono の X 入力メソッドを使わない（F5～F7 の SendKeys 中のキー入力で Mono が落ちるため）
+export MONO_IOMAP=all FONTCONFIG_FILE=$PWD/src/fonts.conf MONO_WINFORMS_XIM_STYLE=disabled
 if [ "${1:-}" = test ]; then
   dotnet build tests/MT2517.Tests.vbproj -c Release -v q -nologo
   cd tests/bin/Release/net48
