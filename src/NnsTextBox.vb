@@ -51,15 +51,6 @@ Namespace NnsTextBox
             End If
         End Sub
 
-        ''' <summary>Ｆキーはフォーカスを移さないので、日付はその前に書式化しておく</summary>
-        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-            Dim keyCode As Keys = keyData And Keys.KeyCode
-            If NnsMode = USE_MODE.DATE AndAlso Not Me.ReadOnly AndAlso keyCode >= Keys.F1 AndAlso keyCode <= Keys.F24 Then
-                fncDate_Format()
-            End If
-            Return MyBase.ProcessCmdKey(msg, keyData)
-        End Function
-
         Protected Overrides Sub OnLostFocus(ByVal e As EventArgs)
             If Not Me.ReadOnly Then subExit_Check()
             MyBase.OnLostFocus(e)
@@ -79,7 +70,7 @@ Namespace NnsTextBox
             Dim blnOK As Boolean
 
             NnsErrValue = False
-            If strVal = "" Then Exit Sub
+            If strVal = "" AndAlso NnsMode <> USE_MODE.DATE Then Exit Sub
             blnOK = IsNumeric(strVal) AndAlso CDec(strVal) >= NnsMinValue AndAlso CDec(strVal) <= NnsMaxValue
             If NnsMode = USE_MODE.DATE Then blnOK = fncDate_Format() AndAlso blnOK
             If Not blnOK AndAlso NnsExitCheck Then

@@ -75,12 +75,23 @@ Namespace cntFkeyPanel
             End Select
         End Sub
 
-        ''' <summary>キーボードのＦキー（1～12）。２段目表示中は 13～24 として扱う。</summary>
+        ''' <summary>
+        ''' キーボードのＦキー（1～12）。２段目表示中は 13～24 として扱う。クリックと同じく先にキーへ
+        ''' フォーカスを移して入力欄を離れるときのチェックを通し、入力欄が自分のチェックでエラーなら
+        ''' キーを実行しない。キーがフォーカスを動かさなかったときは入力欄に戻す。
+        ''' </summary>
         Public Sub cntFkey_Down_Chk(ByVal intI As Integer)
             If intI < 1 Or intI > C_KEY Then Exit Sub
             Dim intK As Integer = intI + (mintRow - 1) * C_KEY
             RaiseEvent cntFkey_Mouse(False, intK)
-            If mcntFPintF_FUNC(intK) Then RaiseEvent cntFkey_Down(intK)
+            If Not mcntFPintF_FUNC(intK) Then Exit Sub
+            Dim txtBox As NnsTextBox.NnsTextBox = TryCast(ParentForm.ActiveControl, NnsTextBox.NnsTextBox)
+            If txtBox IsNot Nothing Then
+                mbtnKey(intI).Focus()
+                If txtBox.NnsErrValue Then Exit Sub
+            End If
+            RaiseEvent cntFkey_Down(intK)
+            If txtBox IsNot Nothing AndAlso mbtnKey(intI).Focused Then txtBox.Focus()
         End Sub
 
         Private Sub subKey_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)

@@ -90,6 +90,20 @@ Public Class SalesTests
         Assert.That(fncRow(1).Cells("YOSAN").FormattedValue, [Is].EqualTo("7"))
     End Sub
 
+    <Test> Public Sub 誤った日付も空の日付もキーのF12で日付のメッセージとなり集計しない()
+        Dim box As NnsTextBox.NnsTextBox = TestHelper.fncBox(mfrm, "txt日付From")
+        For Each strDate As String In {"20261399", ""}
+            mfrm.ActiveControl = box
+            box.Text = strDate
+            Dim lstMsg As List(Of String) = TestHelper.fncCatchMsgBox()
+            subKey(mfrm, Keys.F12)
+            Assert.That(lstMsg, [Is].EqualTo({"入力は 日付 です。"}), strDate)
+            Assert.That(fncGrid().Visible, [Is].False)
+            Assert.That(box.ReadOnly, [Is].False)
+        Next
+        box.Text = "20261215" ' 閉じるときの日付のチェックを通す
+    End Sub
+
     <Test> Public Sub 店舗のない範囲はメッセージ15()
         Dim lstMsg As List(Of String) = TestHelper.fncCatchMsgBox()
         subType(mfrm, "txt店舗From", "5", "txt店舗To")

@@ -21,9 +21,14 @@ Public Class StoreTests
         Assert.That(TestHelper.fncLabel(mfrm, "lbl店舗NmFrom"), [Is].EqualTo(""))
     End Sub
 
-    <Test> Public Sub 空にした店舗は初期値に戻る()
-        subType(mfrm, "txt店舗To", "", "txt店舗From")
-        Assert.That(TestHelper.fncBox(mfrm, "txt店舗To").Text, [Is].EqualTo("99999"))
+    <Test> Public Sub 空にした店舗は初期値に戻りキーのF12はメッセージ17()
+        Dim box As NnsTextBox.NnsTextBox = TestHelper.fncBox(mfrm, "txt店舗From")
+        mfrm.ActiveControl = box
+        box.Text = ""
+        subKey(mfrm, Keys.F12)
+        Assert.That(box.Text, [Is].EqualTo("0"))
+        Assert.That(mfrm.CntFP.mcntFPstrMsg, [Is].EqualTo("入力エラーが発生しています！"))
+        Assert.That(CType(mfrm.Controls.Find("dgvTENPOData", True)(0), DataGridView).Visible, [Is].False)
     End Sub
 
     <Test> Public Sub 開始が終了より大きいとメッセージ16でF12はメッセージ17()
