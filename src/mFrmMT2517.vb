@@ -168,11 +168,13 @@ Public Class mFrmMT2517
 
         If gobjCommDB.pfc共通開始(Nothing) = False Then
             MsgBox("プログラム開始できませんでした。強制終了いたします。")
+            End
             Exit Sub
         End If
 
         If gobjCommDB.pfcDBOpen = False Then
             MsgBox("データベースに接続できませんでした。強制終了いたします。")
+            End
             Exit Sub
         End If
 
