@@ -1057,11 +1057,7 @@ Public Class mFrmMT2517
         Dim rowNew As DataRow = gdtbMain.NewRow
 
         rowNew("TENPO") = mintTENPO
-        ' Types 3 and 4 insert only the key here, so for a store first seen in yesterday's or
-        ' budget data the value lands in the row only if it already existed.
-        If intType = 1 Or intType = 2 Then
-            subMain_Update(intType, rowNew, dRow)
-        End If
+        subMain_Update(intType, rowNew, dRow)
         gdtbMain.Rows.Add(rowNew)
 
     End Sub
