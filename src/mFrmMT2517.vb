@@ -1480,7 +1480,7 @@ Public Class mFrmMT2517
 #Region "FPファンクションイベント（オーバーライド）"
     ' F各ボタンのイベントの設定
     Private Sub CntFP_cntFkey_Down(ByVal e As Integer) Handles CntFP.cntFkey_Down
-        Dim frmPrint As mFrmRptPrint = New mFrmRptPrint()
+        Dim frmPrint As mFrmRptPrint
         Dim frm設定 As FrmMT2517_設定
 
         gcntFP = CntFP
@@ -1510,7 +1510,9 @@ Public Class mFrmMT2517
                 subScreenImage_Get()
 
                 gintPrintType = 1 '印字区分（１：手動印字　２：自動印字　３：ＰＤＦ出力）
+                frmPrint = New mFrmRptPrint()
                 frmPrint.ShowDialog()
+                frmPrint.Dispose()
                 frmPrint = Nothing
 
             Case F即印刷
@@ -1529,8 +1531,10 @@ Public Class mFrmMT2517
 
                 gintPrintType = 2 '印字区分（１：手動印字　２：自動印字　３：ＰＤＦ出力）
 
+                frmPrint = New mFrmRptPrint()
                 frmPrint.ShowDialog()
 
+                frmPrint.Dispose()
                 frmPrint = Nothing
 
 
@@ -1561,7 +1565,9 @@ Public Class mFrmMT2517
                     Call subScreenImage_Get()
 
                     gintPrintType = 3 '印字区分（１：手動印字　２：自動印字　３：ＰＤＦ出力）
+                    frmPrint = New mFrmRptPrint()
                     frmPrint.ShowDialog()
+                    frmPrint.Dispose()
                     frmPrint = Nothing
 
                     With gobjCommDB
