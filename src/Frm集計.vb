@@ -43,7 +43,8 @@ Public MustInherit Class Frm集計
 
     Private Sub subRun()
         gblnCancel = Not fnc集計()
-        Close()
+        ' Close ではなく DialogResult で閉じる：Mono は別のモーダル画面（F5 のプレビューなど）が作業中だと Close を受け付けない
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Function fnc集計() As Boolean

@@ -60,4 +60,26 @@ Public Class PrintTests
         subKey(mfrm, Keys.F5)
         Assert.That(blnPreview, [Is].True)
     End Sub
+
+    <Test> Public Sub プレビューを開いたままでも自動更新は終わる()
+        Dim blnStuck As Boolean
+        ' 集計画面が閉じないまま残ったら、失敗として記録して閉じる（テストを止めないため）
+        Dim tmrRescue As New Timer With {.Interval = 10000}
+        AddHandler tmrRescue.Tick, Sub()
+                                       tmrRescue.Stop()
+                                       blnStuck = gFrm集計合計.Visible
+                                       If blnStuck Then gFrm集計合計.DialogResult = DialogResult.Cancel
+                                   End Sub
+        TestHelper.subOnModal("PrintPreviewDialog", Sub(f)
+                                                       TestHelper.fncExec("INSERT INTO T_URIAGE SELECT 1, CAST(TO_CHAR(LOCALTIMESTAMP, 'YYYYMMDD') AS INTEGER), 1, 1, 1, 500")
+                                                       TestHelper.subSetActive(f)
+                                                       tmrRescue.Start()
+                                                       mfrm.GetType().GetMethod("Timer2_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(mfrm, {Nothing, EventArgs.Empty})
+                                                       TestHelper.subSetActive(Nothing)
+                                                       f.Close()
+                                                   End Sub)
+        subKey(mfrm, Keys.F5)
+        Assert.That(blnStuck, [Is].False)
+        Assert.That(TestHelper.fncLabel(mfrm, "lblKINGAKU"), [Is].EqualTo("500"))
+    End Sub
 End Class

@@ -116,6 +116,34 @@ Public Class TestHelper
         Return lst
     End Function
 
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Shared Function XOpenDisplay(ptrName As IntPtr) As IntPtr
+    End Function
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Shared Function XDefaultRootWindow(ptrDisplay As IntPtr) As IntPtr
+    End Function
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Shared Function XInternAtom(ptrDisplay As IntPtr, strName As String, blnOnlyIfExists As Boolean) As IntPtr
+    End Function
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Shared Function XChangeProperty(ptrDisplay As IntPtr, ptrWindow As IntPtr, ptrProperty As IntPtr, ptrType As IntPtr, intFormat As Integer, intMode As Integer, ByRef ptrData As IntPtr, intCount As Integer) As Integer
+    End Function
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Shared Function XDeleteProperty(ptrDisplay As IntPtr, ptrWindow As IntPtr, ptrProperty As IntPtr) As Integer
+    End Function
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Shared Function XCloseDisplay(ptrDisplay As IntPtr) As Integer
+    End Function
+
+    ''' <summary>
+    ''' ウィンドウマネージャーのように frm を作業中の窓（_NET_ACTIVE_WINDOW）にする。Nothing で消す。
+    ''' Mono の Form.ActiveForm はこれを読むが、テストの Xvfb にはウィンドウマネージャーがない。
+    ''' </summary>
+    Public Shared Sub subSetActive(frm As Form)
+        Dim ptrDisplay As IntPtr = XOpenDisplay(IntPtr.Zero)
+        Dim ptrAtom As IntPtr = XInternAtom(ptrDisplay, "_NET_ACTIVE_WINDOW", False)
+        If frm Is Nothing Then
+            XDeleteProperty(ptrDisplay, XDefaultRootWindow(ptrDisplay), ptrAtom)
+        Else
+            XChangeProperty(ptrDisplay, XDefaultRootWindow(ptrDisplay), ptrAtom, New IntPtr(33), 32, 0, frm.Handle, 1) ' 33：XA_WINDOW
+        End If
+        XCloseDisplay(ptrDisplay)
+    End Sub
+
     Public Shared Function fncBox(frm As Form, strName As String) As NnsTextBox.NnsTextBox
         Return CType(frm.Controls.Find(strName, True)(0), NnsTextBox.NnsTextBox)
     End Function
