@@ -676,11 +676,11 @@ Public Class mFrmMT2517
 
     End Sub
 
-    Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblKOSU.Click
+    Private Sub lblKOSU_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblKOSU.Click
 
     End Sub
 
-    Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblYUKEI.Click
+    Private Sub lblYUKEI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblYUKEI.Click
 
     End Sub
 
@@ -1918,8 +1918,8 @@ Public Class mFrmMT2517
                 mblnERR_On = True
             Else
                 ' Only the first five characters are used as the store code, matching MaxLength 5.
-                Dim type As Integer = CInt(VB.Mid(Me.txt店舗From.Text, 1, 5))
-                lbl店舗NmFrom.Text = fncTenpo_Nm_Get(type)
+                Dim intTenpo As Integer = CInt(VB.Mid(Me.txt店舗From.Text, 1, 5))
+                lbl店舗NmFrom.Text = fncTenpo_Nm_Get(intTenpo)
                 ' 0 is the open lower end of the range, so no store name is shown for it.
                 If Me.txt店舗From.Text = "0" Then lbl店舗NmFrom.Text = ""
             End If
@@ -1960,8 +1960,8 @@ Public Class mFrmMT2517
                 Me.txt店舗To.Focus()
                 mblnERR_On = True
             Else
-                Dim type As Integer = CInt(VB.Mid(Me.txt店舗To.Text, 1, 5))
-                lbl店舗NmTo.Text = fncTenpo_Nm_Get(type)
+                Dim intTenpo As Integer = CInt(VB.Mid(Me.txt店舗To.Text, 1, 5))
+                lbl店舗NmTo.Text = fncTenpo_Nm_Get(intTenpo)
                 ' 99999 is the open upper end of the range, so no store name is shown for it.
                 If Me.txt店舗To.Text = "99999" Then
                     lbl店舗NmTo.Text = ""
