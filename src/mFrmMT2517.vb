@@ -870,8 +870,8 @@ Public Class mFrmMT2517
 
         ' The range saved at the last close overrides the initial store From and To from the store
         ' record, so the screen reopens on the range last used.
-        gudt項目Data(3).mlngInitFrom = CInt(mXml画面定義.Xml店舗S)
-        gudt項目Data(3).mlngInitTo = CInt(mXml画面定義.Xml店舗E)
+        gudt項目Data(C_店舗).mlngInitFrom = CInt(mXml画面定義.Xml店舗S)
+        gudt項目Data(C_店舗).mlngInitTo = CInt(mXml画面定義.Xml店舗E)
 
     End Sub
 
@@ -1341,20 +1341,18 @@ Public Class mFrmMT2517
             .gblnFrmDisp = False
             .WindowState = FormWindowState.Minimized
 
-            .gPara基本(1).blnWhereFlag = True
-            .gPara基本(1).lngFrom = intdate
-            .gPara基本(1).lngTo = intdate
+            .gPara基本(C_日付).blnWhereFlag = True
+            .gPara基本(C_日付).lngFrom = intdate
+            .gPara基本(C_日付).lngTo = intdate
 
             '全店舗指定時は店舗条件なし
             If Not (inttenpo_s = 0 And inttenpo_E = 99999) Then
-                ' Index 3 carries the store range and index 1 carries the date, matching C_店舗 and
-                ' C_日付.
-                .gPara基本(3).blnWhereFlag = True
-                .gPara基本(3).lngFrom = inttenpo_s
-                .gPara基本(3).lngTo = inttenpo_E
+                .gPara基本(C_店舗).blnWhereFlag = True
+                .gPara基本(C_店舗).lngFrom = inttenpo_s
+                .gPara基本(C_店舗).lngTo = inttenpo_E
             End If
-            .gPara基本(3).intGroup = 0
-            .gPara取得(3).blnGetFlag = True
+            .gPara基本(C_店舗).intGroup = 0
+            .gPara取得(C_店舗).blnGetFlag = True
 
             If intType = 1 Then
                 .gPara明細(1).blnGetFlag = True
@@ -1385,17 +1383,17 @@ Public Class mFrmMT2517
             .gblnFrmDisp = False
             .WindowState = FormWindowState.Minimized
 
-            .gPara基本(1).blnWhereFlag = True
-            .gPara基本(1).lngFrom = intdate
-            .gPara基本(1).lngTo = intdate
+            .gPara基本(C_日付).blnWhereFlag = True
+            .gPara基本(C_日付).lngFrom = intdate
+            .gPara基本(C_日付).lngTo = intdate
 
             '全店舗指定時は店舗条件なし
             If Not (inttenpo_s = 0 And inttenpo_E = 99999) Then
-                .gPara基本(3).blnWhereFlag = True
-                .gPara基本(3).lngFrom = inttenpo_s
-                .gPara基本(3).lngTo = inttenpo_E
+                .gPara基本(C_店舗).blnWhereFlag = True
+                .gPara基本(C_店舗).lngFrom = inttenpo_s
+                .gPara基本(C_店舗).lngTo = inttenpo_E
             End If
-            .gPara基本(3).intGroup = 0
+            .gPara基本(C_店舗).intGroup = 0
             .gPara取得(30).blnGetFlag = True
             .gPara明細(4).blnGetFlag = True
 
@@ -1452,7 +1450,7 @@ Public Class mFrmMT2517
     Private Sub CntFP_cntFkey_Mouse(ByVal e As Boolean, ByVal intI As Integer) Handles CntFP.cntFkey_Mouse
         Select Case e
             Case True ' イベントソースがマウスの場合
-                If 1 = intI Or 3 = intI Or 13 = intI Then
+                If F終了 = intI Or F中止 = intI Or F担当 = intI Then
                     If gintIni処理店舗 = 99999 Then
                         Select Case CInt(Me.ActiveControl.Tag)
                             Case 5
@@ -1860,7 +1858,7 @@ Public Class mFrmMT2517
             ' 3. txt日付From and txt時間From also carry Tag 5, so Home there opens the store lookup
             ' too.
             Case 5, 6
-                intTargetTag = 3
+                intTargetTag = C_店舗
         End Select
 
         ' Only items whose Home field is above zero have a lookup.
@@ -2195,7 +2193,7 @@ Public Class mFrmMT2517
         ' mintMax_項目 is 60, so the loop covers item indexes 1 to 30.
         For i As Integer = 1 To CInt(mintMax_項目 / 2)
             Select Case i
-                Case 1
+                Case C_日付
                     If gudt項目Data(i).mintFlag = 1 Then
                         lbl日付.Left = gudt項目Data(i).mintPosX
                         txt日付From.Left = gudt項目Data(i).mintPosX + C_Left_A
@@ -2213,7 +2211,7 @@ Public Class mFrmMT2517
                         ' slashes, e.g. 12345678 becomes 1234/56/78.
                         txt日付From.Text = VB.Format(gintSTART_Date, "0000/00/00")
                     End If
-                Case 2
+                Case C_時間
                     If gudt項目Data(i).mintFlag = 1 Then
                         lbl時間.Left = gudt項目Data(i).mintPosX
                         txt時間From.Left = gudt項目Data(i).mintPosX + C_Left_A
@@ -2229,7 +2227,7 @@ Public Class mFrmMT2517
                         txt時間From.ReadOnly = True
                         txt時間From.Text = ""
                     End If
-                Case 3
+                Case C_店舗
                     If gudt項目Data(i).mintFlag = 1 Then
                         lbl店舗.Left = gudt項目Data(i).mintPosX
                         txt店舗From.Left = gudt項目Data(i).mintPosX + C_Left_A
