@@ -6,7 +6,7 @@ Public Class clsSystem
     End Structure
 
     ''' <summary>fncシステム_変更 で書き込む項目（27：PRICE8）</summary>
-    Private Const C_PRICE8 As Integer = 27
+    Public Const C_PRICE8 As Integer = 27
 
     Public mcnnMate As NpgsqlConnection
     Public mobjcommDB As clsCommDB

@@ -125,7 +125,7 @@ Public Class mFrmMT2517
     ''' Holds the enabled state of panel keys 1 to 24. subFkey_Function copies it back to the panel,
     ''' so change a key here and then call subFkey_Function.
     ''' </summary>
-    Dim Fkey(C_年月) As Boolean 'F-KEY 更新用
+    Dim Fkey(24) As Boolean 'F-KEY 更新用
 
     Private mblnChk_Cancel As Boolean
     Private mblnERR_On As Boolean '入力誤り時、TRUE
@@ -365,7 +365,7 @@ Public Class mFrmMT2517
 
         '=================================================
         'メニューボタンの状態を自分のウィンドウのFkey_Indexにコピーする
-        For intI = 1 To C_年月
+        For intI = 1 To 24
             ' The local copy starts from the panel's state set just above.
             Fkey(intI) = CntFP.mcntFPintF_FUNC(intI)
         Next
@@ -407,7 +407,7 @@ Public Class mFrmMT2517
         'Fkeyセット
         '=================================================
         'メニューボタンの状態を自分のウィンドウのFkey_Indexにコピーする
-        For intI = 1 To C_年月
+        For intI = 1 To 24
             CntFP.mcntFPintF_FUNC(intI) = Fkey(intI)
         Next
         'ＣＮＴＦＰ設定
@@ -642,7 +642,7 @@ Public Class mFrmMT2517
                 ' The flag is cleared and written back before the refresh. After a successful
                 ' write, the next 5-second tick does not see it again.
                 If .mudtSYSTM(0).mdecPRICE8 = 1 Then 'システム再計算フラグ
-                    .mbln有効(C_発注日付) = True
+                    .mbln有効(clsSystem.C_PRICE8) = True
                     .mudtSYSTM(0).mdecPRICE8 = 0
                     .fncシステム_変更()
 
@@ -1484,7 +1484,7 @@ Public Class mFrmMT2517
         gcntFP = CntFP
 
         ' Every F-key clears the progress bar and the status message before acting.
-        CntFP.mcntFPintPbar(F終了) = 0
+        CntFP.mcntFPintPbar(1) = 0
         CntFP.cntsubFP_Disp(F即印刷)
 
         CntFP.mcntFPstrMsg = ""
@@ -1651,7 +1651,7 @@ Public Class mFrmMT2517
             ' For tables 4, 10, 18, 20 and 28, the lookup is narrowed to a single store when the
             ' store item is shown. With a To box this happens only when From equals To. Otherwise
             ' no lookup opens, because intHomeMode stays 0.
-            Case 4, C_商品, C_区分, 20, C_ダミー1
+            Case 4, 10, 18, 20, 28
                 If gudt項目Data(C_店舗).mintFlag = 1 Then
 
                     If gudt項目Data(C_店舗).mintToTxtFlag = 1 Then
