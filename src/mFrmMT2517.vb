@@ -156,8 +156,6 @@ Public Class mFrmMT2517
     '========================================================
 #Region "frmメニュー Load処理"
     Private Sub mFrmMT2517_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim intI As Integer 'カウンター
-
         ' The version in the header comes from the assembly's product version.
         gstrVER = "Ver " & Me.ProductVersion
 
@@ -489,10 +487,6 @@ Public Class mFrmMT2517
 
         gobjCommDB.pfcCSV_Write_Main()
 
-        Dim strファイル名 As String
-
-        strファイル名 = gobjCommDB.mstrCSV_Write_File_Name
-
         Select Case gobjCommDB.mintCSV_Write_Status
             Case 0
                 With gobjCommDB
@@ -627,10 +621,6 @@ Public Class mFrmMT2517
     ''' record for the recalculation flag and refreshes at once when the flag is found.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim strSQL As String
-
-        Dim blnCHK As Boolean
-
         If blnSyoriGo = True Then
 
             With gobjSystm
@@ -1634,10 +1624,8 @@ Public Class mFrmMT2517
     ''' mintHomeFlag is set to 1 for the LostFocus handlers to pick up.
     ''' </summary>
     Private Sub subHome_Key_Down(intTag As Integer)
-        Dim frm汎用ヘルプ As frmMASTER_GET.mfrmMASTER_GET
         Dim intHomeMode As Integer
         Dim intTablename As Integer
-        Dim intSec_Flg As Integer
 
         intTablename = gudt項目Data(intTag).mintHome
 
@@ -1805,8 +1793,6 @@ Public Class mFrmMT2517
     Private Sub subGetTenpoNM()
 
         Dim dcolKEYS(0) As DataColumn
-        Dim strWHERE As String = ""
-        Dim blnCHK As Boolean
 
         ' The CD primary key is what Rows.Find in fncTenpo_Nm_Get and the combo lookups depend on.
         dcolKEYS(0) = gdtbTenpo.Columns.Add("CD", System.Type.GetType("System.Int32"))
@@ -1816,7 +1802,7 @@ Public Class mFrmMT2517
 
         With gobjTenpo
             .mintKAISYA = gintIni会社
-            blnCHK = .fncSQL_DataTable_Index_Get(gdtbTenpo)
+            .fncSQL_DataTable_Index_Get(gdtbTenpo)
         End With
 
     End Sub
