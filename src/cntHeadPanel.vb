@@ -1,4 +1,4 @@
-Namespace cntHaedPanel
+Namespace cntHeadPanel
     ''' <summary>
     ''' ヘッダーパネル。mcntHP_NAME：0 タイトル　1 店舗名　2 バージョン　3/4 5/6 7/8 見出しと値
     ''' （店舗・端末・担当者）　9 担当者名またはメッセージ

@@ -20,7 +20,7 @@ Partial Class mFrmMT2517
     Friend WithEvents CntFP As cntFkeyPanel.cntFkeyPanel
     Friend WithEvents lbl店舗 As System.Windows.Forms.Label
     Private WithEvents txt店舗From As NnsTextBox.NnsTextBox
-    Friend WithEvents CntHP As cntHaedPanel.cntHeadPanel
+    Friend WithEvents CntHP As cntHeadPanel.cntHeadPanel
     Friend WithEvents lbl処理区分 As System.Windows.Forms.Label
     Private WithEvents txt店舗To As NnsTextBox.NnsTextBox
     Friend WithEvents lbl店舗から As System.Windows.Forms.Label
@@ -72,7 +72,7 @@ Partial Class mFrmMT2517
         Dim DataGridViewCellStyle11 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Me.lbl店舗 = New System.Windows.Forms.Label()
         Me.CntFP = New cntFkeyPanel.cntFkeyPanel()
-        Me.CntHP = New cntHaedPanel.cntHeadPanel()
+        Me.CntHP = New cntHeadPanel.cntHeadPanel()
         Me.lbl処理区分 = New System.Windows.Forms.Label()
         Me.txt店舗From = New NnsTextBox.NnsTextBox()
         Me.txt店舗To = New NnsTextBox.NnsTextBox()
