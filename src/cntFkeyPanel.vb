@@ -7,7 +7,7 @@ Namespace cntFkeyPanel
         Inherits System.Windows.Forms.UserControl
 
         Private Const C_KEY As Integer = 12
-        Private Const C_MAX As Integer = 24
+        Public Const C_MAX As Integer = 24
 
         Public mcntFPintF_FUNC(C_MAX) As Boolean
         Public mcntFPstrL_NAME(C_MAX) As String

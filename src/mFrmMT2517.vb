@@ -125,7 +125,7 @@ Public Class mFrmMT2517
     ''' Holds the enabled state of panel keys 1 to 24. subFkey_Function copies it back to the panel,
     ''' so change a key here and then call subFkey_Function.
     ''' </summary>
-    Dim Fkey(24) As Boolean 'F-KEY 更新用
+    Dim Fkey(cntFkeyPanel.cntFkeyPanel.C_MAX) As Boolean 'F-KEY 更新用
 
     Private mblnChk_Cancel As Boolean
     Private mblnERR_On As Boolean '入力誤り時、TRUE
@@ -363,7 +363,7 @@ Public Class mFrmMT2517
 
         '=================================================
         'メニューボタンの状態を自分のウィンドウのFkey_Indexにコピーする
-        For intI = 1 To 24
+        For intI = 1 To cntFkeyPanel.cntFkeyPanel.C_MAX
             ' The local copy starts from the panel's state set just above.
             Fkey(intI) = CntFP.mcntFPintF_FUNC(intI)
         Next
@@ -405,7 +405,7 @@ Public Class mFrmMT2517
         'Fkeyセット
         '=================================================
         'メニューボタンの状態を自分のウィンドウのFkey_Indexにコピーする
-        For intI = 1 To 24
+        For intI = 1 To cntFkeyPanel.cntFkeyPanel.C_MAX
             CntFP.mcntFPintF_FUNC(intI) = Fkey(intI)
         Next
         'ＣＮＴＦＰ設定
